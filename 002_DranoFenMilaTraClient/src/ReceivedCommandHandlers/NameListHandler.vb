@@ -1,0 +1,74 @@
+#Region " Option Statements "
+
+Option Explicit On
+Option Strict On
+Option Infer Off
+
+#End Region
+
+
+Namespace ReceivedCommandHandlers
+
+    '''<summary>
+    ''' See <see cref="IReceivedCommandHandler" /> for more information.
+    '''</summary>
+    Public Class NameListHandler
+
+        Implements IReceivedCommandHandler
+
+#Region " Constructors "
+
+        '''<summary>
+        ''' Creates a new <see cref="NameListHandler" /> instance.
+        '''</summary>
+        Public Sub New()
+
+        End Sub
+
+#End Region
+
+#Region " Public Instance Methods "
+
+        '''<summary>
+        ''' See <see cref="IReceivedCommandHandler.CanHandle" /> for more information.
+        '''</summary>
+        Public Function CanHandle(ByVal commandName As String) As Boolean Implements IReceivedCommandHandler.CanHandle
+
+            ' 353 is the IRC name-list reply; the command name must match exactly.
+            Return (commandName = "353")
+
+        End Function
+
+        '''<summary>
+        ''' See <see cref="IReceivedCommandHandler.Execute" /> for more information.
+        '''</summary>
+        Public Function Execute(ByVal args As ReceivedCommandExecutionEventArgs) As Boolean Implements IReceivedCommandHandler.Execute
+
+            If args Is Nothing Then Throw New ArgumentNullException("args")
+
+            Dim nickname As String
+            Dim nicknames As NicknameCollection = args.Client.Nicknames
+
+            nicknames.EnableListChangedEvent = False
+
+            ' Each 353 line replaces the whole list, so names from an earlier 353 line are
+            ' dropped.
+            nicknames.Clear()
+
+            For Each nickname In args.Text.Replace("  ", " ").Split(New Char() {" "c})
+                ' Removes every "@" and "~" in the name, not only a leading one. For example,
+                ' "@bob" is stored as "bob".
+                nicknames.Add(nickname.Replace("@", String.Empty).Replace("~", String.Empty))
+            Next nickname
+
+            nicknames.EnableListChangedEvent = True
+
+            Return True
+
+        End Function
+
+#End Region
+
+    End Class
+
+End Namespace
