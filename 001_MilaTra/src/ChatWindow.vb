@@ -738,27 +738,27 @@ Public Class ChatWindow
             ' Any other style leaves both styles at ServerText, the enum's zero value, and
             ' doubleDot at False.
             Select Case style
-                Case IrcMessageStyle.Server
+                Case IrcMessageStyle.MessageFromServer
                     doubleDot = True
                     styleRA = TextStyle.ServerText
                     styleT = TextStyle.ServerText
 
-                Case IrcMessageStyle.OtherUser
+                Case IrcMessageStyle.MessageFromForeignPartner
                     doubleDot = True
                     styleRA = TextStyle.ForeignNick
                     styleT = TextStyle.MessageText
 
-                Case IrcMessageStyle.OwnUser
+                Case IrcMessageStyle.MessageFromSelf
                     doubleDot = True
                     styleRA = TextStyle.OwnNick
                     styleT = TextStyle.MessageText
 
-                Case IrcMessageStyle.OtherUserAction
+                Case IrcMessageStyle.ActionFromForeignPartner
                     doubleDot = False
                     styleRA = TextStyle.ActionForeignRecipient
                     styleT = TextStyle.ActionMessage
 
-                Case IrcMessageStyle.OwnUserAction
+                Case IrcMessageStyle.ActionFromSelf
                     doubleDot = False
                     styleRA = TextStyle.ActionOwnRecipient
                     styleT = TextStyle.ActionMessage
