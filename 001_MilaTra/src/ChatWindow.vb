@@ -281,8 +281,8 @@ Public Class ChatWindow
                 ' Text inserted at the end takes the formatting of the text before it, such as the
                 ' grey colour and right alignment of a timestamp. Colour and alignment are
                 ' therefore reset before every segment.
-                .SelectionColor = Me.CLog.ForeColor
                 .SelectionAlignment = HorizontalAlignment.Left
+                .SelectionColor = Me.CLog.ForeColor
                 Select Case style
                     Case TextStyle.OwnNick
                         .SelectionFont = Me.myFontNormal
@@ -812,6 +812,8 @@ Public Class ChatWindow
     ''' Wählt den gesamten Text aus.
     ''' </summary>
     Public Sub SelectAll()
+        ' Mono's SelectAll selects nothing while the caret stands at the end of the log.
+        CLog.SelectionStart = 0
         CLog.SelectAll()
     End Sub
 
