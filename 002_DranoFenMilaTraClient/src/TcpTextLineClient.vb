@@ -149,7 +149,7 @@ Public Class TcpTextLineClient
                         End If
                     Next
                     If lastIndex < textLines.Length - 1 Then
-                        Me.myFirstPartOfNextLine = textLines(textLines.Length - 1)
+                        Me.myFirstPartOfNextLine &= textLines(textLines.Length - 1)
                     Else
                         Me.myFirstPartOfNextLine = String.Empty
                     End If
