@@ -59,6 +59,23 @@ Friend Module Helpers
         Return form
     End Function
 
+    ''' <summary>
+    ''' Runs the body on a main window that connected at start and joined a new channel, where
+    ''' a peer waits; the window is closed afterwards.
+    ''' </summary>
+    Public Sub InChannel(ByVal body As Action(Of MainForm, Peer, String, String))
+        Dim channelName As String = Unique("#c")
+        Using peer As New Peer(Unique("p"), channelName)
+            Dim nickname As String = Unique("n")
+            Dim form As MainForm = StartMainForm(nickname, channelName)
+            Try
+                body(form, peer, nickname, channelName)
+            Finally
+                CloseMainForm(form)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Disconnects without the question and closes the main window.</summary>
     Public Sub CloseMainForm(ByVal form As MainForm)
         form.DisconnectToolStripMenuItem.PerformClick()

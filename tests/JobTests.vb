@@ -88,97 +88,76 @@ Public Class JobTests
 
     <Fact()>
     Public Sub Job04_ChannelTrafficIsShown()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                Dim log As RichTextBox = ChatWindow(form, channelName).CLog
-                Assert.Contains(peer.Nickname, form.CNicknames.Items.Cast(Of String)())
-                peer.Client.Send("PRIVMSG " & channelName & " :hello all")
-                peer.Client.Send("PRIVMSG " & channelName & " :" & ChrW(1) & "ACTION waves" & ChrW(1))
-                peer.Client.Send("MODE " & channelName & " +o " & nickname)
-                Using other As New Peer(Unique("q"), channelName)
-                    Assert.True(WaitFor(Function() form.CNicknames.Items.Contains(other.Nickname)))
-                    other.Client.Send("NICK " & other.Nickname & "r")
-                    Assert.True(WaitFor(Function() form.CNicknames.Items.Contains(other.Nickname & "r")))
-                    other.Client.Send("PART " & channelName & " :bye")
-                    Assert.True(WaitFor(Function() Not form.CNicknames.Items.Contains(other.Nickname & "r")))
-                    Assert.Contains(other.Nickname & " kommt in den Chat.", log.Text)
-                    Assert.Contains(other.Nickname & " heißt jetzt " & other.Nickname & "r.", log.Text)
-                    Assert.Contains(other.Nickname & "r verlässt den Chat (bye).", log.Text)
-                End Using
-                Assert.Contains(peer.Nickname & ": hello all", log.Text)
-                Assert.Contains(peer.Nickname & " waves", log.Text)
-                Assert.Contains(peer.Nickname & " erteilt " & nickname & " Operatorrechte.", log.Text)
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            Dim log As RichTextBox = ChatWindow(form, channelName).CLog
+            Assert.Contains(peer.Nickname, form.CNicknames.Items.Cast(Of String)())
+            peer.Client.Send("PRIVMSG " & channelName & " :hello all")
+            peer.Client.Send("PRIVMSG " & channelName & " :" & ChrW(1) & "ACTION waves" & ChrW(1))
+            peer.Client.Send("MODE " & channelName & " +o " & nickname)
+            Using other As New Peer(Unique("q"), channelName)
+                Assert.True(WaitFor(Function() form.CNicknames.Items.Contains(other.Nickname)))
+                other.Client.Send("NICK " & other.Nickname & "r")
+                Assert.True(WaitFor(Function() form.CNicknames.Items.Contains(other.Nickname & "r")))
+                other.Client.Send("PART " & channelName & " :bye")
+                Assert.True(WaitFor(Function() Not form.CNicknames.Items.Contains(other.Nickname & "r")))
+                Assert.Contains(other.Nickname & " kommt in den Chat.", log.Text)
+                Assert.Contains(other.Nickname & " heißt jetzt " & other.Nickname & "r.", log.Text)
+                Assert.Contains(other.Nickname & "r verlässt den Chat (bye).", log.Text)
+            End Using
+            Assert.Contains(peer.Nickname & ": hello all", log.Text)
+            Assert.Contains(peer.Nickname & " waves", log.Text)
+            Assert.Contains(peer.Nickname & " erteilt " & nickname & " Operatorrechte.", log.Text)
+        End Sub)
     End Sub
 
     <Fact()>
     Public Sub Job05_SendMessagesActionsNoticesAndCommands()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                Dim window As ChatWindow = ChatWindow(form, channelName)
-                Dim send As Action(Of String) = Sub(text)
-                                                    window.CMessage.Text = text
-                                                    window.CSend.PerformClick()
-                                                End Sub
-                send("hello peer")
-                Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & channelName & " :hello peer")))
-                Assert.Contains(nickname & ": hello peer", window.CLog.Text)
-                send("/me waves")
-                Assert.True(WaitFor(Function() peer.Has(":" & ChrW(1) & "ACTION waves" & ChrW(1))))
-                send("/notice " & peer.Nickname & " psst")
-                Assert.True(WaitFor(Function() peer.Has("NOTICE " & peer.Nickname & " :psst")))
-                send("/privmsg " & peer.Nickname & " :raw line")
-                Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & peer.Nickname & " :raw line")))
-                send(String.Join(" ", Enumerable.Repeat("word", 120)))
-                Assert.True(WaitFor(Function() peer.Lines.Where(Function(line) line.Contains(":word word")).Count() = 2))
-                Dim question As String = Nothing
-                OnMessageBox(DialogResult.Cancel, Sub(text) question = text)
-                send("one" & vbCrLf & "two" & vbCrLf & "three" & vbCrLf & "four")
-                Assert.Equal("Sollen diese 4 Zeilen tatsächlich gesendet werden?", question)
-                Pump(300)
-                Assert.False(peer.Has(":one"))
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            Dim window As ChatWindow = ChatWindow(form, channelName)
+            Dim send As Action(Of String) = Sub(text)
+                                                window.CMessage.Text = text
+                                                window.CSend.PerformClick()
+                                            End Sub
+            send("hello peer")
+            Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & channelName & " :hello peer")))
+            Assert.Contains(nickname & ": hello peer", window.CLog.Text)
+            send("/me waves")
+            Assert.True(WaitFor(Function() peer.Has(":" & ChrW(1) & "ACTION waves" & ChrW(1))))
+            send("/notice " & peer.Nickname & " psst")
+            Assert.True(WaitFor(Function() peer.Has("NOTICE " & peer.Nickname & " :psst")))
+            send("/privmsg " & peer.Nickname & " :raw line")
+            Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & peer.Nickname & " :raw line")))
+            send(String.Join(" ", Enumerable.Repeat("word", 120)))
+            Assert.True(WaitFor(Function() peer.Lines.Where(Function(line) line.Contains(":word word")).Count() = 2))
+            Dim question As String = Nothing
+            OnMessageBox(DialogResult.Cancel, Sub(text) question = text)
+            send("one" & vbCrLf & "two" & vbCrLf & "three" & vbCrLf & "four")
+            Assert.Equal("Sollen diese 4 Zeilen tatsächlich gesendet werden?", question)
+            Pump(300)
+            Assert.False(peer.Has(":one"))
+        End Sub)
     End Sub
 
     <Fact()>
     Public Sub Job06_PrivateChatOpensFollowsAndIsReused()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                peer.Client.Send("PRIVMSG " & nickname & " :private hi")
-                Assert.True(WaitFor(Function() ChatWindow(form, peer.Nickname) IsNot Nothing))
-                Dim privateWindow As ChatWindow = ChatWindow(form, peer.Nickname)
-                Assert.True(WaitFor(Function() privateWindow.CLog.Text.Contains("private hi")))
-                form.CNicknames.SelectedItem = peer.Nickname
-                GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.CNicknames, New Object() {EventArgs.Empty})
-                Assert.Equal(2, ChatWindows(form).Count)
-                Assert.Same(privateWindow, form.ActiveMdiChild)
-                privateWindow.CMessage.Text = "answer"
-                privateWindow.CSend.PerformClick()
-                Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & peer.Nickname & " :answer")))
-                peer.Client.Send("NICK " & peer.Nickname & "z")
-                Assert.True(WaitFor(Function() privateWindow.Text = peer.Nickname & "z"))
-                peer.Client.Send("PRIVMSG " & nickname & " :renamed")
-                Assert.True(WaitFor(Function() privateWindow.CLog.Text.Contains("renamed")))
-                Assert.Equal(2, ChatWindows(form).Count)
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            peer.Client.Send("PRIVMSG " & nickname & " :private hi")
+            Assert.True(WaitFor(Function() ChatWindow(form, peer.Nickname) IsNot Nothing))
+            Dim privateWindow As ChatWindow = ChatWindow(form, peer.Nickname)
+            Assert.True(WaitFor(Function() privateWindow.CLog.Text.Contains("private hi")))
+            form.CNicknames.SelectedItem = peer.Nickname
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.CNicknames, New Object() {EventArgs.Empty})
+            Assert.Equal(2, ChatWindows(form).Count)
+            Assert.Same(privateWindow, form.ActiveMdiChild)
+            privateWindow.CMessage.Text = "answer"
+            privateWindow.CSend.PerformClick()
+            Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & peer.Nickname & " :answer")))
+            peer.Client.Send("NICK " & peer.Nickname & "z")
+            Assert.True(WaitFor(Function() privateWindow.Text = peer.Nickname & "z"))
+            peer.Client.Send("PRIVMSG " & nickname & " :renamed")
+            Assert.True(WaitFor(Function() privateWindow.CLog.Text.Contains("renamed")))
+            Assert.Equal(2, ChatWindows(form).Count)
+        End Sub)
     End Sub
 
     <Fact()>
@@ -201,61 +180,49 @@ Public Class JobTests
 
     <Fact()>
     Public Sub Job08_NicknameCompletion()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim form As MainForm = StartMainForm(Unique("n"), channelName)
-            Try
-                Dim window As ChatWindow = ChatWindow(form, channelName)
-                window.CMessage.Text = "hi xyz"
-                Assert.False(window.CCompleteNickname.Enabled)
-                window.CMessage.Text = "hi " & peer.Nickname.Substring(0, 3)
-                Assert.True(window.CCompleteNickname.Enabled)
-                window.CCompleteNickname.PerformClick()
-                Assert.Equal("hi " & peer.Nickname, window.CMessage.Text)
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            Dim window As ChatWindow = ChatWindow(form, channelName)
+            window.CMessage.Text = "hi xyz"
+            Assert.False(window.CCompleteNickname.Enabled)
+            window.CMessage.Text = "hi " & peer.Nickname.Substring(0, 3)
+            Assert.True(window.CCompleteNickname.Enabled)
+            window.CCompleteNickname.PerformClick()
+            Assert.Equal("hi " & peer.Nickname, window.CMessage.Text)
+        End Sub)
     End Sub
 
     <Fact()>
     Public Sub Job09_AutoTextIsAddedEditedDeletedAndSent()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim form As MainForm = StartMainForm(Unique("n"), channelName)
-            Try
-                Dim autoText As AutoTextControl = form.CAutoTextControl
-                Dim window As ChatWindow = ChatWindow(form, channelName)
-                OnDialog(Of AutoTextEditor)(Sub(editor)
-                                                editor.CText.Text = "Hallo "
-                                                editor.CAppendLastJoin.PerformClick()
-                                                editor.COK.PerformClick()
-                                            End Sub)
-                autoText.CAdd.PerformClick()
-                Assert.Equal(New String() {"Hallo {LastJoin}"}, Settings.AutoText.Cast(Of String)())
-                Using other As New Peer(Unique("q"), channelName)
-                    Assert.True(WaitFor(Function() form.CNicknames.Items.Contains(other.Nickname)))
-                    autoText.CAutoTextList.SelectedIndex = 0
-                    autoText.CAppend.PerformClick()
-                    Assert.Equal("Hallo " & other.Nickname, window.CMessage.Text)
-                    window.CMessage.Text = String.Empty
-                    autoText.CSend.PerformClick()
-                    Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & channelName & " :Hallo " & other.Nickname)))
-                End Using
-                OnDialog(Of AutoTextEditor)(Sub(editor)
-                                                editor.CText.Text = "Tschüss"
-                                                editor.COK.PerformClick()
-                                            End Sub)
-                autoText.CEdit.PerformClick()
-                Assert.Equal(New String() {"Tschüss"}, Settings.AutoText.Cast(Of String)())
+        InChannel(Sub(form, peer, nickname, channelName)
+            Dim autoText As AutoTextControl = form.CAutoTextControl
+            Dim window As ChatWindow = ChatWindow(form, channelName)
+            OnDialog(Of AutoTextEditor)(Sub(editor)
+                                            editor.CText.Text = "Hallo "
+                                            editor.CAppendLastJoin.PerformClick()
+                                            editor.COK.PerformClick()
+                                        End Sub)
+            autoText.CAdd.PerformClick()
+            Assert.Equal(New String() {"Hallo {LastJoin}"}, Settings.AutoText.Cast(Of String)())
+            Using other As New Peer(Unique("q"), channelName)
+                Assert.True(WaitFor(Function() form.CNicknames.Items.Contains(other.Nickname)))
                 autoText.CAutoTextList.SelectedIndex = 0
-                OnMessageBox(DialogResult.OK, Sub(text) Return)
-                autoText.CDelete.PerformClick()
-                Assert.Empty(Settings.AutoText)
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+                autoText.CAppend.PerformClick()
+                Assert.Equal("Hallo " & other.Nickname, window.CMessage.Text)
+                window.CMessage.Text = String.Empty
+                autoText.CSend.PerformClick()
+                Assert.True(WaitFor(Function() peer.Has("PRIVMSG " & channelName & " :Hallo " & other.Nickname)))
+            End Using
+            OnDialog(Of AutoTextEditor)(Sub(editor)
+                                            editor.CText.Text = "Tschüss"
+                                            editor.COK.PerformClick()
+                                        End Sub)
+            autoText.CEdit.PerformClick()
+            Assert.Equal(New String() {"Tschüss"}, Settings.AutoText.Cast(Of String)())
+            autoText.CAutoTextList.SelectedIndex = 0
+            OnMessageBox(DialogResult.OK, Sub(text) Return)
+            autoText.CDelete.PerformClick()
+            Assert.Empty(Settings.AutoText)
+        End Sub)
     End Sub
 
     <Fact()>
@@ -299,61 +266,47 @@ Public Class JobTests
 
     <Fact()>
     Public Sub Job12_SoundOptionFontAndColour()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                form.SoundOnOwnNickToolStripMenuItem.PerformClick()
-                Assert.True(Settings.SoundOnOwnNickname)
-                peer.Client.Send("PRIVMSG " & channelName & " :hi " & nickname.ToUpper())
-                Dim window As ChatWindow = ChatWindow(form, channelName)
-                Assert.True(WaitFor(Function() window.CLog.Text.Contains("hi " & nickname.ToUpper())))
-                OnDialog(Of Form)(Sub(dialog)
-                                      form.CFontDialog.Font = New Font("Arial", 12)
-                                      form.CFontDialog.Color = Color.Blue
-                                      dialog.DialogResult = DialogResult.OK
-                                  End Sub, "DialogForm")
-                form.FontToolStripMenuItem.PerformClick()
-                Assert.Equal(12.0F, window.LogFont.Size)
-                Assert.Equal(Color.Blue.ToArgb(), window.LogFontColor.ToArgb())
-                Settings.Reload()
-                Assert.Equal(12.0F, Settings.LogFont.Size)
-                Assert.Equal(Color.Blue.ToArgb(), Settings.LogFontColor.ToArgb())
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            form.SoundOnOwnNickToolStripMenuItem.PerformClick()
+            Assert.True(Settings.SoundOnOwnNickname)
+            peer.Client.Send("PRIVMSG " & channelName & " :hi " & nickname.ToUpper())
+            Dim window As ChatWindow = ChatWindow(form, channelName)
+            Assert.True(WaitFor(Function() window.CLog.Text.Contains("hi " & nickname.ToUpper())))
+            OnDialog(Of Form)(Sub(dialog)
+                                  form.CFontDialog.Font = New Font("Arial", 12)
+                                  form.CFontDialog.Color = Color.Blue
+                                  dialog.DialogResult = DialogResult.OK
+                              End Sub, "DialogForm")
+            form.FontToolStripMenuItem.PerformClick()
+            Assert.Equal(12.0F, window.LogFont.Size)
+            Assert.Equal(Color.Blue.ToArgb(), window.LogFontColor.ToArgb())
+            Settings.Reload()
+            Assert.Equal(12.0F, Settings.LogFont.Size)
+            Assert.Equal(Color.Blue.ToArgb(), Settings.LogFontColor.ToArgb())
+        End Sub)
     End Sub
 
     <Fact()>
     Public Sub Job13_ArrangeWindowsAndTheWindowStrip()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                peer.Client.Send("PRIVMSG " & nickname & " :private")
-                Assert.True(WaitFor(Function() ChatWindows(form).Count = 2))
-                Dim strip As ToolStrip = form.CMdiManagerToolStrip
-                Assert.Equal(New String() {channelName, peer.Nickname}.OrderBy(Function(text) text), strip.Items.Cast(Of ToolStripItem)().Select(Function(item) item.Text).OrderBy(Function(text) text))
-                For Each item As ToolStripItem In strip.Items.Cast(Of ToolStripItem)().ToList()
-                    item.PerformClick()
-                    Assert.Equal(item.Text, form.ActiveMdiChild.Text)
-                Next
-                form.TileVerticalToolStripMenuItem.PerformClick()
-                Dim windows As List(Of ChatWindow) = ChatWindows(form)
-                Assert.Equal(windows(0).Top, windows(1).Top)
-                Assert.NotEqual(windows(0).Left, windows(1).Left)
-                form.TileHorizontalToolStripMenuItem.PerformClick()
-                Assert.Equal(windows(0).Left, windows(1).Left)
-                Assert.NotEqual(windows(0).Top, windows(1).Top)
-                ChatWindow(form, peer.Nickname).Close()
-                Assert.True(WaitFor(Function() strip.Items.Count = 1))
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            peer.Client.Send("PRIVMSG " & nickname & " :private")
+            Assert.True(WaitFor(Function() ChatWindows(form).Count = 2))
+            Dim strip As ToolStrip = form.CMdiManagerToolStrip
+            Assert.Equal(New String() {channelName, peer.Nickname}.OrderBy(Function(text) text), strip.Items.Cast(Of ToolStripItem)().Select(Function(item) item.Text).OrderBy(Function(text) text))
+            For Each item As ToolStripItem In strip.Items.Cast(Of ToolStripItem)().ToList()
+                item.PerformClick()
+                Assert.Equal(item.Text, form.ActiveMdiChild.Text)
+            Next
+            form.TileVerticalToolStripMenuItem.PerformClick()
+            Dim windows As List(Of ChatWindow) = ChatWindows(form)
+            Assert.Equal(windows(0).Top, windows(1).Top)
+            Assert.NotEqual(windows(0).Left, windows(1).Left)
+            form.TileHorizontalToolStripMenuItem.PerformClick()
+            Assert.Equal(windows(0).Left, windows(1).Left)
+            Assert.NotEqual(windows(0).Top, windows(1).Top)
+            ChatWindow(form, peer.Nickname).Close()
+            Assert.True(WaitFor(Function() strip.Items.Count = 1))
+        End Sub)
     End Sub
 
     <Fact()>
@@ -375,19 +328,12 @@ Public Class JobTests
 
     <Fact()>
     Public Sub Job15_DisconnectSendsQuitAndClosesTheChatWindows()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                form.DisconnectToolStripMenuItem.PerformClick()
-                Assert.True(WaitFor(Function() peer.Has(":" & nickname & "!") AndAlso peer.Has(" QUIT :""SF Chat""")), String.Join(vbLf, peer.Lines))
-                Assert.Empty(ChatWindows(form))
-                Assert.Equal("SF Chat", form.Text)
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            form.DisconnectToolStripMenuItem.PerformClick()
+            Assert.True(WaitFor(Function() peer.Has(":" & nickname & "!") AndAlso peer.Has(" QUIT :""SF Chat""")), String.Join(vbLf, peer.Lines))
+            Assert.Empty(ChatWindows(form))
+            Assert.Equal("SF Chat", form.Text)
+        End Sub)
     End Sub
 
     <Fact()>

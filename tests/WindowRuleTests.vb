@@ -130,22 +130,15 @@ Public Class WindowRuleTests
 
     <Fact()>
     Public Sub ClosingTheMainChatWindowDisconnectsAndCancelKeepsTheProgramOpen()
-        Dim channelName As String = Unique("#c")
-        Using peer As New Peer(Unique("p"), channelName)
-            Dim nickname As String = Unique("n")
-            Dim form As MainForm = StartMainForm(nickname, channelName)
-            Try
-                OnMessageBox(DialogResult.Cancel, Sub(text) Return)
-                form.Close()
-                Assert.True(form.Visible)
-                Assert.Equal(Server & " - SF Chat", form.Text)
-                ChatWindow(form, channelName).Close()
-                Assert.True(WaitFor(Function() peer.Has(":" & nickname & "!") AndAlso peer.Has(" QUIT :""SF Chat""")))
-                Assert.Equal("SF Chat", form.Text)
-                Assert.Empty(ChatWindows(form))
-            Finally
-                CloseMainForm(form)
-            End Try
-        End Using
+        InChannel(Sub(form, peer, nickname, channelName)
+            OnMessageBox(DialogResult.Cancel, Sub(text) Return)
+            form.Close()
+            Assert.True(form.Visible)
+            Assert.Equal(Server & " - SF Chat", form.Text)
+            ChatWindow(form, channelName).Close()
+            Assert.True(WaitFor(Function() peer.Has(":" & nickname & "!") AndAlso peer.Has(" QUIT :""SF Chat""")))
+            Assert.Equal("SF Chat", form.Text)
+            Assert.Empty(ChatWindows(form))
+        End Sub)
     End Sub
 End Class
