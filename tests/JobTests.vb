@@ -297,6 +297,9 @@ Public Class JobTests
                 item.PerformClick()
                 Assert.Equal(item.Text, form.ActiveMdiChild.Text)
             Next
+            form.WindowToolStripMenuItem.ShowDropDown()
+            Assert.Contains(peer.Nickname, form.WindowToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().Select(Function(item) item.Text).Last())
+            form.WindowToolStripMenuItem.HideDropDown()
             form.TileVerticalToolStripMenuItem.PerformClick()
             Dim windows As List(Of ChatWindow) = ChatWindows(form)
             Assert.Equal(windows(0).Top, windows(1).Top)
