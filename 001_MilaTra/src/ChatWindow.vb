@@ -280,7 +280,8 @@ Public Class ChatWindow
                 .Select(.TextLength, 0)
                 ' Text inserted at the end takes the formatting of the text before it, such as the
                 ' grey colour and right alignment of a timestamp. Colour and alignment are
-                ' therefore reset before every segment.
+                ' therefore reset before every segment, alignment first: Mono's RichTextBox throws when
+                ' the colour is set on an empty right-aligned line.
                 .SelectionAlignment = HorizontalAlignment.Left
                 .SelectionColor = Me.CLog.ForeColor
                 Select Case style
