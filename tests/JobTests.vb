@@ -363,14 +363,17 @@ Public Class JobTests
     Public Sub Job17_InfoDialogShowsNameAndVersion()
         Dim form As MainForm = StartMainForm()
         Dim shown As String = Nothing
+        Dim fits As Boolean
         Try
             OnDialog(Of DranoFen.WinForms.StandardForms.InfoDialog)(Sub(dialog)
-                                                                         shown = String.Join("|", dialog.Controls.Cast(Of Control)().Select(Function(control) control.Text))
+                                                                         Dim label As Label = dialog.Controls.OfType(Of Label)().Single()
+                                                                         shown = label.Text
+                                                                         fits = label.GetPreferredSize(New Size(label.Width, 0)).Height <= label.Height
                                                                          dialog.Close()
                                                                      End Sub)
             form.InfoToolStripMenuItem.PerformClick()
-            Assert.Contains("MilaTra", shown)
-            Assert.Contains("Version 1.0.0", shown)
+            Assert.Equal("MilaTra" & Environment.NewLine & "Version 1.0.0", shown)
+            Assert.True(fits, "the version is cut off")
         Finally
             CloseMainForm(form)
         End Try
