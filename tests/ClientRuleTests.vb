@@ -79,6 +79,9 @@ Public Class ClientRuleTests
         Assert.Empty(myLine.Sent)
         myLine.CheckInput()
         Assert.Equal(New String() {"USER me " & Environment.MachineName & " srv :me", "NICK me", "PONG abc"}, myLine.Sent)
+        Receive("PING def")
+        myLine.CheckInput()
+        Assert.Equal("PONG def", myLine.Sent.Last())
         Assert.Equal("#chan||1 - Current global users|MessageFromServer", Receive(":srv 266 me 1 1 :Current global users"))
         Assert.True(myClient.IsJoined)
         Receive(":srv 266 me 1 1 :again")
@@ -90,6 +93,9 @@ Public Class ClientRuleTests
     Public Sub JoinPartQuitKickAndNameListKeepTheNicknames()
         Receive(":srv 353 me = #chan :@me ~bob  anna")
         Assert.Equal(New String() {"anna", "bob", "me"}, myClient.GetSortedNicknames())
+        Receive(":srv 353 me = #chan :+carl")
+        Assert.Equal(New String() {"anna", "bob", "carl", "me"}, myClient.GetSortedNicknames())
+        Receive(":srv 366 me #chan :End of NAMES list")
         Receive(":srv 353 me = #chan :me bert")
         Assert.Equal(New String() {"bert", "me"}, myClient.GetSortedNicknames())
         Assert.Equal("||carl kommt in den Chat.|MessageFromServer", Receive(":carl!u@h JOIN :#chan"))
@@ -110,7 +116,8 @@ Public Class ClientRuleTests
     Public Sub ModeSignsAndLetters()
         Assert.Equal("op|#chan|erteilt bob Operatorrechte.|ActionFromForeignPartner", Receive(":op!u@h MODE #chan +o bob"))
         Assert.Equal("op|#chan|entzieht bob Operatorrechte.|ActionFromForeignPartner", Receive(":op!u@h MODE #chan -O bob"))
-        Assert.Equal("op|#chan|verliert Nicht-Operatoren das Recht, das Thema zu ändern.|ActionFromForeignPartner", Receive(":op!u@h MODE #chan -t"))
+        Assert.Equal("op|#chan|erteilt Nicht-Operatoren das Recht, das Thema zu ändern.|ActionFromForeignPartner", Receive(":op!u@h MODE #chan -t"))
+        Assert.Equal("op|#chan|entzieht Nicht-Operatoren das Recht, das Thema zu ändern.|ActionFromForeignPartner", Receive(":op!u@h MODE #chan +t"))
         Assert.Equal("op|#chan|erhält das unbekannte Attribut 'ot'.|ActionFromSelf", Receive(":op!u@h MODE #chan +ot"))
         Assert.Equal("op|#chan o bob|Unbekanntes Kommando erhalten: :op!u@h MODE #chan o bob|MessageFromForeignPartner", Receive(":op!u@h MODE #chan o bob"))
         Assert.Equal("op|#chan +|Unbekanntes Kommando erhalten: :op!u@h MODE #chan +|MessageFromForeignPartner", Receive(":op!u@h MODE #chan +"))
@@ -145,7 +152,7 @@ Public Class ClientRuleTests
         Assert.Equal("srv|me bob 3725 86400|Zuletzt geschrieben vor 1:02:05, angemeldet seit " & New Date(1970, 1, 2, 0, 0, 0, DateTimeKind.Utc).ToLocalTime().ToString("F") & "|MessageFromServer", Receive(":srv 317 me bob 3725 86400 :seconds idle"))
         Assert.Equal("#chan||bob x|MessageFromServer", Receive(":srv 317 me you bob x"))
         Assert.Equal("#chan||42 x - t|MessageFromServer", Receive(":srv 999 me #chan 42 x :t"))
-        Assert.Equal("#chan|||MessageFromServer", Receive(":srv 999 me :only text"))
+        Assert.Equal("#chan||only text|MessageFromServer", Receive(":srv 999 me :only text"))
     End Sub
 
     <Fact()>
@@ -258,6 +265,8 @@ Public Class ClientRuleTests
         Using client As New TcpTextLineClient("localhost", CType(listener.LocalEndpoint, IPEndPoint).Port, Encoding.UTF8)
             Dim received As New List(Of String)
             Dim sent As New List(Of String)
+            Dim closed As Integer = 0
+            AddHandler client.Closed, Sub(sender, e) closed += 1
             AddHandler client.ReceivedLine, Sub(sender, e) received.Add(e.Text)
             AddHandler client.SentLine, Sub(sender, e) sent.Add(e.Text)
             Using server As TcpClient = listener.AcceptTcpClient()
@@ -273,7 +282,11 @@ Public Class ClientRuleTests
                 Assert.Equal(New String() {"NICK me"}, sent)
                 Dim buffer(99) As Byte
                 Assert.Equal("NICK me" & Environment.NewLine, Encoding.UTF8.GetString(buffer, 0, stream.Read(buffer, 0, 100)))
+                Assert.Equal(0, closed)
             End Using
+            Assert.True(WaitFor(Function() closed > 0))
+            Pump(300)
+            Assert.Equal(1, closed)
         End Using
         listener.Stop()
     End Sub

@@ -136,6 +136,7 @@ Public Class JobTests
             Assert.Equal("Sollen diese 4 Zeilen tatsächlich gesendet werden?", question)
             Pump(300)
             Assert.False(peer.Has(":one"))
+            Assert.Contains("four", window.CMessage.Text)
         End Sub)
     End Sub
 
@@ -158,6 +159,29 @@ Public Class JobTests
             peer.Client.Send("PRIVMSG " & nickname & " :renamed")
             Assert.True(WaitFor(Function() privateWindow.CLog.Text.Contains("renamed")))
             Assert.Equal(2, ChatWindows(form).Count)
+            ' Another user takes the name of the partner who left, while both windows are open.
+            Using other As New Peer(Unique("q"), channelName)
+                other.Client.Send("PRIVMSG " & nickname & " :other hi")
+                Assert.True(WaitFor(Function() ChatWindow(form, other.Nickname) IsNot Nothing))
+                Dim otherWindow As ChatWindow = ChatWindow(form, other.Nickname)
+                peer.Client.Send("QUIT")
+                Assert.True(WaitFor(Function() Not form.CNicknames.Items.Contains(peer.Nickname & "z")))
+                other.Client.Send("NICK " & peer.Nickname & "z")
+                Assert.True(WaitFor(Function() otherWindow.Text = peer.Nickname & "z"))
+                other.Client.Send("PRIVMSG " & nickname & " :same name")
+                Assert.True(WaitFor(Function() otherWindow.CLog.Text.Contains("same name")))
+            End Using
+            ' A private window whose sender is the own nickname sends to its recipient.
+            Dim line As New FakeLineClient()
+            Using window As New ChatWindow()
+                window.IrcClient = New IrcClient(line, "#chan", "me")
+                window.SenderName = "me"
+                window.RecipientName = "anna"
+                window.Show()
+                window.CMessage.Text = "to anna"
+                window.CSend.PerformClick()
+            End Using
+            Assert.Equal("PRIVMSG anna :to anna", line.Sent.Single())
         End Sub)
     End Sub
 
@@ -414,6 +438,8 @@ Public Class JobTests
         Dim utf8 As Encoding = ChatEncodingHelper.GetEncoding(ChatEncoding.Utf8)
         Assert.Equal("Grüße ä", utf8.GetString(New Byte() {&H47, &H72, &HC3, &HBC, &HC3, &H9F, &H65, &H20, &HE4}))
         Assert.Equal("plain text", ChatEncodingHelper.ConvertText("plain text"))
-        Assert.Equal("Kä", ChatEncodingHelper.ConvertText("K" & ChrW(&HFFFD)))
+        Dim misread As String = ChatEncodingHelper.GetEncoding(ChatEncoding.Iso885915).GetString(Encoding.UTF8.GetBytes("Kä Öl ü ß"))
+        Assert.Equal("Kä Öl ü ß" & vbLf, ChatEncodingHelper.ConvertText(misread & vbLf))
+        Assert.Equal("K" & ChrW(&HFFFD) & vbLf, ChatEncodingHelper.ConvertText("K" & ChrW(&HFFFD) & vbLf))
     End Sub
 End Class

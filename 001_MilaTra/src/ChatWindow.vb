@@ -226,8 +226,8 @@ Public Class ChatWindow
             End If
             If Me.myFontTimeStamp Is Nothing Then
                 ' Timestamp font is two thirds of the log size, so 7.8 pt gives 5.2 pt. The two
-                ' colours are only computed together with this font, so later changes to ForeColor
-                ' or BackColor do not reach them.
+                ' colours are only computed together with this font, so changes to ForeColor or
+                ' BackColor reach them only after the next LogFont change.
                 Me.myFontTimeStamp = New Font(.Font.FontFamily, (.Font.Size * 2) / 3, FontStyle.Italic)
                 ' Halfway between text and background. Black on white gives (127, 127, 127).
                 Me.myTimestampColor = ChatWindow.AverageColor(Me.CLog.ForeColor, 1, Me.CLog.BackColor, 1)
@@ -455,11 +455,11 @@ Public Class ChatWindow
         Try
             If msgLines.Count > 0 Then
                 ' Up to three lines are sent at once. More than three need OK, and Cancel sends
-                ' none.
+                ' none and keeps the input.
                 If msgLines.Count <= 3 OrElse MessageBox.Show(Me, String.Format("Sollen diese {0:N0} Zeilen tatsächlich gesendet werden?", msgLines.Count), Me.ParentForm.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
-                    ' An empty sender means the target is the recipient, otherwise it is the
-                    ' sender.
-                    If Me.SenderName.Length = 0 Then
+                    ' As in SetTitle, an empty sender or the own nickname means the target is the
+                    ' recipient, otherwise it is the sender.
+                    If Me.SenderName.Length = 0 Or Me.SenderName = Me.IrcClient.Nickname Then
                         targetName = Me.RecipientName
                     Else
                         targetName = Me.SenderName
@@ -470,6 +470,8 @@ Public Class ChatWindow
                     For Each msg In msgLines
                         Me.IrcClient.SendMessage(targetName, msg, True)
                     Next
+                Else
+                    Exit Sub
                 End If
             End If
             Me.CMessage.Text = String.Empty
@@ -670,6 +672,7 @@ Public Class ChatWindow
                 Me.myFontBold = Nothing
                 Me.myFontBoldItalic = Nothing
                 Me.myFontDistance = Nothing
+                Me.myFontTimeStamp = Nothing
             End With
         End Set
     End Property

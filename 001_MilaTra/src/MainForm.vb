@@ -501,18 +501,18 @@ Public Class MainForm
         Dim aKey As String = e.OldNickname & vbTab & myIrcClient.Nickname
         Dim aChatWindow As ChatWindow
         ' A private window may be keyed with the partner first or with the own nickname first.
-        ' Both cases are rekeyed to "new<Tab>own". Dictionary.Add throws if that key already
-        ' exists.
+        ' Both cases are rekeyed to "new<Tab>own". A window still stored under that key, from a
+        ' partner who left under the new name, loses its entry to the renamed one.
         If myTargetedChatWindows.ContainsKey(aKey) Then
             aChatWindow = myTargetedChatWindows.Item(aKey)
             RemoveChatWindow(e.OldNickname, myIrcClient.Nickname)
-            myTargetedChatWindows.Add(e.NewNickname & vbTab & myIrcClient.Nickname, aChatWindow)
+            myTargetedChatWindows.Item(e.NewNickname & vbTab & myIrcClient.Nickname) = aChatWindow
         End If
         aKey = myIrcClient.Nickname & vbTab & e.OldNickname
         If myTargetedChatWindows.ContainsKey(aKey) Then
             aChatWindow = myTargetedChatWindows.Item(aKey)
             RemoveChatWindow(e.OldNickname, myIrcClient.Nickname)
-            myTargetedChatWindows.Add(e.NewNickname & vbTab & myIrcClient.Nickname, aChatWindow)
+            myTargetedChatWindows.Item(e.NewNickname & vbTab & myIrcClient.Nickname) = aChatWindow
         End If
 
         'Private-Chat-Fenster updaten, wer dort drinsteckt
@@ -524,7 +524,7 @@ Public Class MainForm
                 If myTargetedChatWindows.ContainsKey(aKey) Then
                     Dim aTempChatWindow As ChatWindow = myTargetedChatWindows.Item(aKey)
                     RemoveChatWindow(aChatWindow.SenderName, aChatWindow.RecipientName)
-                    myTargetedChatWindows.Add(e.NewNickname & vbTab & aChatWindow.RecipientName, aTempChatWindow)
+                    myTargetedChatWindows.Item(e.NewNickname & vbTab & aChatWindow.RecipientName) = aTempChatWindow
                 End If
                 aChatWindow.SenderName = e.NewNickname
             End If
@@ -533,7 +533,7 @@ Public Class MainForm
                 If myTargetedChatWindows.ContainsKey(aKey) Then
                     Dim aTempChatWindow As ChatWindow = myTargetedChatWindows.Item(aKey)
                     RemoveChatWindow(aChatWindow.SenderName, aChatWindow.RecipientName)
-                    myTargetedChatWindows.Add(aChatWindow.SenderName & vbTab & e.NewNickname, aTempChatWindow)
+                    myTargetedChatWindows.Item(aChatWindow.SenderName & vbTab & e.NewNickname) = aTempChatWindow
                 End If
                 aChatWindow.RecipientName = e.NewNickname
             End If

@@ -42,12 +42,14 @@ Public Module ChatEncodingHelper
 
         If isUtf8 Then Return text
 
-        Dim isoBytes() As Byte = GetEncoding(ChatEncoding.Iso885915).GetBytes("äöüÄÖÜß")
-        Dim utf8chars() As Char = Encoding.UTF8.GetChars(isoBytes)
+        ' The UTF-8 bytes of each umlaut, read as ISO-8859-15, give two chars. Example: "ä" is
+        ' read as "Ã€" and "Ä" as "Ã" and the control char U+0084.
+        Dim utf8Bytes() As Byte = Encoding.UTF8.GetBytes("äöüÄÖÜß")
+        Dim utf8chars() As Char = GetEncoding(ChatEncoding.Iso885915).GetChars(utf8Bytes)
         Dim isoChars() As Char = "äöüÄÖÜß".ToCharArray
-        ' Pairs chars by index, so utf8chars must not be longer than the seven umlaut chars.
-        For i = 0 To utf8chars.Length - 1
-            text = text.Replace(utf8chars(i), isoChars(i))
+        ' Pairs each umlaut with its two chars by index.
+        For i = 0 To isoChars.Length - 1
+            text = text.Replace(New String(utf8chars, 2 * i, 2), isoChars(i))
         Next i
 
         Return text

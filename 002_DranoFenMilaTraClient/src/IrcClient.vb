@@ -225,12 +225,14 @@ Public Class IrcClient
 
             Me.myIsPosting = True
 
-            While myPostedCommands.Count > 0
-                Send(myPostedCommands(0), False)
-                myPostedCommands.RemoveAt(0)
-            End While
-
-            Me.myIsPosting = False
+            Try
+                While myPostedCommands.Count > 0
+                    Send(myPostedCommands(0), False)
+                    myPostedCommands.RemoveAt(0)
+                End While
+            Finally
+                Me.myIsPosting = False
+            End Try
         End If
 
     End Sub

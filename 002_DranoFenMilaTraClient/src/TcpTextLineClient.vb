@@ -15,6 +15,7 @@ Public Class TcpTextLineClient
 
     Dim myTcpClient As TcpClient
     Dim myEncoding As Encoding
+    Dim myDecoder As Decoder
     Dim myHostName As String
     Dim myIsReceiving As Boolean
     Dim myFirstPartOfNextLine As String = String.Empty
@@ -89,6 +90,7 @@ Public Class TcpTextLineClient
         Me.myTcpClient = New TcpClient(hostName, port)
         Me.myHostName = hostName
         Me.myEncoding = encoding
+        Me.myDecoder = encoding.GetDecoder()
         Me.myTimer = New Timer
         ' Ticks every 100 ms, and each tick drains every byte available at that moment.
         Me.myTimer.Interval = 100
@@ -111,6 +113,12 @@ Public Class TcpTextLineClient
                 Dim bytesAvailable As Integer = Me.myTcpClient.Available
                 If bytesAvailable = 0 Then
                     Me.myIsReceiving = False
+                    ' Readable with no bytes available means the server closed the connection.
+                    ' The timer stops, so Closed is raised once.
+                    If Me.myTimer.Enabled AndAlso Me.myTcpClient.Client.Poll(0, SelectMode.SelectRead) Then
+                        Me.myTimer.Enabled = False
+                        Me.OnClosed()
+                    End If
                     Me.OnIdle()
                     Exit Do
                 End If
@@ -126,7 +134,9 @@ Public Class TcpTextLineClient
                     Me.CheckClosed()
                 End Try
                 If bytesRead > 0 Then
-                    Dim text As String = myEncoding.GetString(buffer, 0, bytesRead)
+                    ' The decoder keeps the bytes of a char that is split across two reads.
+                    Dim chars(Me.myDecoder.GetCharCount(buffer, 0, bytesRead) - 1) As Char
+                    Dim text As String = New String(chars, 0, Me.myDecoder.GetChars(buffer, 0, bytesRead, chars, 0))
                     ' Any mix of CR and LF becomes a single CR before splitting. Example: "a" CR
                     ' LF "b" CR LF gives "a", "b" and a final empty piece.
                     Dim textLines() As String = text.Replace(ControlChars.Lf, ControlChars.Cr).Replace(ControlChars.Cr & ControlChars.Cr, ControlChars.Cr).Split(ControlChars.Cr)
@@ -145,7 +155,13 @@ Public Class TcpTextLineClient
                         ' Empty pieces, from a trailing line end or from blank lines, raise no
                         ' event.
                         If currentLine.Length > 0 Then
-                            Me.OnReceivedLine(New TransferredLineEventArgs(currentLine))
+                            ' A handler's exception ends this read but not the receiving.
+                            Try
+                                Me.OnReceivedLine(New TransferredLineEventArgs(currentLine))
+                            Catch
+                                Me.myIsReceiving = False
+                                Throw
+                            End Try
                         End If
                     Next
                     If lastIndex < textLines.Length - 1 Then

@@ -47,11 +47,11 @@ Public Class LogNumericCommandsHandler
             End If
             message.Append(parts(index))
         Next
-        ' The " - " separator and Text are added only after at least one parameter word.
+        ' The " - " separator is added only between parameter words and Text.
         If message.Length > 0 AndAlso args.Text.Length > 0 Then
             message.Append(" - ")
-            message.Append(args.Text)
         End If
+        message.Append(args.Text)
         args.Client.LogMessage(args.Client.ChannelName, String.Empty, message.ToString, IrcMessageStyle.MessageFromServer)
         args.LogToUser = False
         Return True

@@ -60,8 +60,13 @@ Public Class ModeCommandHandler
                 Case "t"
                     whatText = "das Recht, das Thema zu ändern"
                     ' Because who is fixed here, "t" is always logged in the foreign-partner
-                    ' style.
+                    ' style. Setting "t" takes the right from non-operators.
                     who = "Nicht-Operatoren"
+                    If parts(1)(0) = "+"c Then
+                        result = "entzieht"
+                    Else
+                        result = "erteilt"
+                    End If
                 Case Else
                     whatText = "das unbekannte Attribut '" & parts(1).Substring(1) & "'"
                     If parts.Length > 2 Then

@@ -45,8 +45,12 @@ Namespace ReceivedCommandHandlers
             If args Is Nothing Then Throw New ArgumentNullException("args")
 
             ' The PONG is queued, so it goes out on the next Idle of the text client. The token is
-            ' echoed, e.g. "PING :abc" is answered with "PONG abc".
-            args.Client.PostCommand("PONG " & args.Text)
+            ' echoed, e.g. "PING :abc" and "PING abc" are answered with "PONG abc".
+            If args.Text.Length > 0 Then
+                args.Client.PostCommand("PONG " & args.Text)
+            Else
+                args.Client.PostCommand("PONG " & args.Parameters)
+            End If
 
             ' Ping traffic never reaches the user's log.
             args.LogToUser = False
