@@ -176,7 +176,7 @@ Public Class ChatWindow
     Private Shared Function AverageByte(ByVal value1 As Byte, ByVal weight1 As Integer, ByVal value2 As Byte, ByVal weight2 As Integer) As Integer
         ' Integer division truncates. Example: 200 weighted 1 and 100 weighted 3 gives (200 + 300)
         ' \ 4 = 125. The weights must not add up to zero.
-        Return (CInt(value1) * weight1 + CInt(value2) * weight2) \ (weight1 + weight2)
+        Return (value1 * weight1 + value2 * weight2) \ (weight1 + weight2)
     End Function
 
     ''' <summary>
@@ -443,11 +443,10 @@ Public Class ChatWindow
         Dim line As String
         Dim targetName As String
         Dim msg As String
-        Dim ex As Exception
         ' CRLF and LF are both turned into CR before splitting, so "a\r\nb\nc" gives three lines.
         ' Lines are trimmed, and blank ones are dropped.
-        Dim s() As String = CMessage.Text.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(Chr(13))
-        For Each line In s
+        Dim textLines() As String = CMessage.Text.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(ControlChars.Cr)
+        For Each line In textLines
             If line.Trim().Length > 0 Then
                 msgLines.Add(line.Trim())
             End If
@@ -476,7 +475,7 @@ Public Class ChatWindow
             End If
             Me.CMessage.Text = String.Empty
             Me.CMessage.Focus()
-        Catch ex
+        Catch ex As Exception
             Call MessageBox.Show(Me, "Fehler beim Senden: " & ex.Message, Me.ParentForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -548,7 +547,7 @@ Public Class ChatWindow
 
 #Region "CMessage"
     ''' <summary>
-    ''' Steuert den Aktivierungszustand der Schaltfläche 01 in Abhängigkeit vom Textinhalt.
+    ''' Steuert den Aktivierungszustand der Schaltflächen <see cref="CSend"/> und <see cref="CCompleteNickname"/> in Abhängigkeit vom Textinhalt.
     ''' </summary>
     ''' <param name="sender">Quelle des Ereignisses.</param>
     ''' <param name="e">Ereignisparameter.</param>
@@ -556,7 +555,7 @@ Public Class ChatWindow
         ' This requires IrcClient to be set before the input text changes. Send is enabled only
         ' when there is non-whitespace text.
         Me.CSend.Enabled = Me.CMessage.Text.Trim.Length > 0
-        ' Steuert den Aktivierungszustand der Schaltfläche 02 in Abhängigkeit vom Inhalt der Kontroll-Textbox 00
+        ' Steuert den Aktivierungszustand von CCompleteNickname in Abhängigkeit vom Inhalt von CMessage
         Me.CCompleteNickname.Enabled = Me.myIrcClient.CanCompleteNickname(Me.CMessage.Text)
     End Sub
 #End Region
@@ -724,19 +723,19 @@ Public Class ChatWindow
     ''' <summary>
     ''' Fügt dem Protokoll einen Eintrag mit dem Stil <see cref="IrcMessageStyle"/> ein.
     ''' </summary>
-    ''' <param name="recipient">Empfänger der Nachricht.</param>
+    ''' <param name="senderName">Absender der Nachricht.</param>
     ''' <param name="message">Nachricht.</param>
     ''' <param name="style">Stil.</param>
-    Public Sub AppendTargetedMessage(ByVal recipient As String, ByVal message As String, ByVal style As IrcMessageStyle)
-        ' An empty recipient is written as a plain server line without a nickname.
-        If recipient Is Nothing Then
-            Throw New ArgumentNullException("recipient")
+    Public Sub AppendTargetedMessage(ByVal senderName As String, ByVal message As String, ByVal style As IrcMessageStyle)
+        ' An empty sender is written as a plain server line without a nickname.
+        If senderName Is Nothing Then
+            Throw New ArgumentNullException("senderName")
         ElseIf message Is Nothing Then
             Throw New ArgumentNullException("message")
-        ElseIf recipient.Length = 0 Then
+        ElseIf senderName.Length = 0 Then
             Me.AppendMessage(message)
         Else
-            Dim styleRA, styleT As TextStyle
+            Dim nicknameStyle, messageTextStyle As TextStyle
             Dim doubleDot As Boolean
             Me.CLog.SuspendLayout()
             ' Any other style leaves both styles at ServerText, the enum's zero value, and
@@ -744,38 +743,38 @@ Public Class ChatWindow
             Select Case style
                 Case IrcMessageStyle.MessageFromServer
                     doubleDot = True
-                    styleRA = TextStyle.ServerText
-                    styleT = TextStyle.ServerText
+                    nicknameStyle = TextStyle.ServerText
+                    messageTextStyle = TextStyle.ServerText
 
                 Case IrcMessageStyle.MessageFromForeignPartner
                     doubleDot = True
-                    styleRA = TextStyle.ForeignNick
-                    styleT = TextStyle.MessageText
+                    nicknameStyle = TextStyle.ForeignNick
+                    messageTextStyle = TextStyle.MessageText
 
                 Case IrcMessageStyle.MessageFromSelf
                     doubleDot = True
-                    styleRA = TextStyle.OwnNick
-                    styleT = TextStyle.MessageText
+                    nicknameStyle = TextStyle.OwnNick
+                    messageTextStyle = TextStyle.MessageText
 
                 Case IrcMessageStyle.ActionFromForeignPartner
                     doubleDot = False
-                    styleRA = TextStyle.ActionForeignRecipient
-                    styleT = TextStyle.ActionMessage
+                    nicknameStyle = TextStyle.ActionForeignRecipient
+                    messageTextStyle = TextStyle.ActionMessage
 
                 Case IrcMessageStyle.ActionFromSelf
                     doubleDot = False
-                    styleRA = TextStyle.ActionOwnRecipient
-                    styleT = TextStyle.ActionMessage
+                    nicknameStyle = TextStyle.ActionOwnRecipient
+                    messageTextStyle = TextStyle.ActionMessage
             End Select
             Me.EnsureTimeStamp()
             If doubleDot Then
                 ' A message gets "nick: text", an action "nick text". The nickname sets the
                 ' hanging indent, and the message continues on the same line and ends it.
-                AppendText(True, recipient, ": ", styleRA, True, False)
+                AppendText(True, senderName, ": ", nicknameStyle, True, False)
             Else
-                AppendText(True, recipient, " ", styleRA, True, False)
+                AppendText(True, senderName, " ", nicknameStyle, True, False)
             End If
-            AppendText(False, message, String.Empty, styleT, False, True)
+            AppendText(False, message, String.Empty, messageTextStyle, False, True)
             Me.CLog.ResumeLayout()
         End If
     End Sub

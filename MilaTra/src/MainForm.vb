@@ -458,7 +458,7 @@ Public Class MainForm
         EnableDisableSearching()
     End Sub
 
-    Private Sub myClient_ReceivedTargetedLine(ByVal sender As Object, ByVal e As ReceivedTargetedLineEventArgs) Handles myIrcClient.ReceivedTargetedLine
+    Private Sub myIrcClient_ReceivedTargetedLine(ByVal sender As Object, ByVal e As ReceivedTargetedLineEventArgs) Handles myIrcClient.ReceivedTargetedLine
         If (Not myIrcClient Is Nothing) AndAlso _
            (Not myTextLineClient Is Nothing) AndAlso _
            e.Text.Length > 0 Then
