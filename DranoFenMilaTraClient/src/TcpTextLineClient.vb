@@ -182,7 +182,6 @@ Public Class TcpTextLineClient
             Dim netStream As NetworkStream = Me.myTcpClient.GetStream
             netStream.Write(sendBuffer, 0, sendBuffer.Length)
             netStream.Flush()
-            netStream = Nothing
             Me.OnSentLine(New TransferredLineEventArgs(line))
             ' Reads any reply right after sending instead of waiting for the next tick.
             Me.CheckInput()

@@ -12,11 +12,11 @@ Public Class AutoTextEditor
     End Sub
 
     Private Sub CAppendLastNick_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CAppendLastNick.Click
-        AppendText("{LastNick}")
+        AppendText(ChatWindow.LastNickPlaceholder)
     End Sub
 
     Private Sub CAppendLastJoin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CAppendLastJoin.Click
-        AppendText("{LastJoin}")
+        AppendText(ChatWindow.LastJoinPlaceholder)
     End Sub
 
     Public Property AutoText() As String

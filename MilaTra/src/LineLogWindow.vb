@@ -13,10 +13,10 @@ Public Class LineLogWindow
         ' Selecting the last entry scrolls the newest line into view.
         CListBox.SelectedIndex = CListBox.Items.Count() - 1
     End Sub
-    Private Sub myClient_ReceivedLine(ByVal sender As Object, ByVal e As DranoFen.MilaTra.Client.TransferredLineEventArgs) Handles myClient.ReceivedLine
+    Private Sub myClient_ReceivedLine(ByVal sender As Object, ByVal e As TransferredLineEventArgs) Handles myClient.ReceivedLine
         AddLine(">"c, e.Text)
     End Sub
-    Private Sub myClient_SentLine(ByVal sender As Object, ByVal e As DranoFen.MilaTra.Client.TransferredLineEventArgs) Handles myClient.SentLine
+    Private Sub myClient_SentLine(ByVal sender As Object, ByVal e As TransferredLineEventArgs) Handles myClient.SentLine
         AddLine("<"c, e.Text)
     End Sub
 #End Region

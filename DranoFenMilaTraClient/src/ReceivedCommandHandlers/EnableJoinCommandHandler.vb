@@ -33,9 +33,8 @@ Public Class EnableJoinCommandHandler
         If Not args.Client.IsJoined Then
             args.Client.JoinChannel()
         End If
-        ' Nothing converts to False, so the command is reported as not handled and LogToUser is
-        ' left unchanged.
-        Return Nothing
+        ' The command is reported as not handled, and LogToUser is left unchanged.
+        Return False
     End Function
 
 #End Region

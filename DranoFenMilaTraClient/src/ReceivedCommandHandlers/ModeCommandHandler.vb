@@ -76,7 +76,7 @@ Public Class ModeCommandHandler
                     End If
             End Select
             ' Without a named user, the line is logged as the prefix's own action.
-            If System.String.IsNullOrWhiteSpace(who) Then
+            If String.IsNullOrWhiteSpace(who) Then
                 args.Client.LogMessage(args.Prefix, parts(0), result & " " & whatText & ".", IrcMessageStyle.ActionFromSelf)
             Else
                 args.Client.LogMessage(args.Prefix, parts(0), result & " " & who & " " & whatText & ".", IrcMessageStyle.ActionFromForeignPartner)
