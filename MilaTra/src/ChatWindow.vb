@@ -407,15 +407,22 @@ Public Class ChatWindow
         If Me.IrcClient Is Nothing Then
             Exit Sub
         End If
-        ' The title shows the recipient when there is no sender or the sender is the own nickname,
-        ' otherwise the sender. Before IrcClient is set the title is left unchanged, and setting
-        ' IrcClient applies it.
-        If Me.SenderName.Length = 0 Or Me.SenderName = Me.IrcClient.Nickname Then
-            Me.Text = Me.RecipientName
-        Else
-            Me.Text = Me.SenderName
-        End If
+        ' Before IrcClient is set the title is left unchanged, and setting IrcClient applies it.
+        Me.Text = Me.GetPartnerName()
     End Sub
+
+    ''' <summary>
+    ''' Der Name, den der Titel zeigt und an den gesendet wird.
+    ''' </summary>
+    Private Function GetPartnerName() As String
+        ' The recipient when there is no sender or the sender is the own nickname, otherwise the
+        ' sender.
+        If Me.SenderName.Length = 0 Or Me.SenderName = Me.IrcClient.Nickname Then
+            Return Me.RecipientName
+        Else
+            Return Me.SenderName
+        End If
+    End Function
 
     ''' <summary>
     ''' Vervollständigt den Text in <see cref="CMessage"/>.
@@ -456,13 +463,8 @@ Public Class ChatWindow
                 ' Up to three lines are sent at once. More than three need OK, and Cancel sends
                 ' none and keeps the input.
                 If msgLines.Count <= 3 OrElse MessageBox.Show(Me, String.Format("Sollen diese {0:N0} Zeilen tatsächlich gesendet werden?", msgLines.Count), Me.ParentForm.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
-                    ' As in SetTitle, an empty sender or the own nickname means the target is the
-                    ' recipient, otherwise it is the sender.
-                    If Me.SenderName.Length = 0 Or Me.SenderName = Me.IrcClient.Nickname Then
-                        targetName = Me.RecipientName
-                    Else
-                        targetName = Me.SenderName
-                    End If
+                    ' Sent to the name the title shows.
+                    targetName = Me.GetPartnerName()
                     ' Each line is sent separately and in order. An exception stops the remaining
                     ' lines, shows the error and skips clearing the input, while earlier lines are
                     ' already sent.
